@@ -1,0 +1,3 @@
+Partial Public Class SectionReport1
+
+End Class
