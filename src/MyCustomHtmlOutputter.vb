@@ -40,36 +40,36 @@ Public Class MyCustomHtmlOutputter
                 uniqueFilePath = GenUniqueFileNameWithExtension(".html")
                 ' CreateNew throws if the file exists, so a name taken after the uniqueness check
                 ' fails instead of overwriting.
-                Dim fs As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
-                WriteStreamToStream(info.OutputStream, fs)
-                fs.Close()
+                Using fs As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
+                    WriteStreamToStream(info.OutputStream, fs)
+                End Using
             Case HtmlOutputKind.HtmlPage
                 ' Only HtmlPage sets mainPage, so if several pages are written, the last one wins.
                 mainPage = GenUniqueFileNameWithExtension(".html")
-                Dim fs As New System.IO.FileStream(mainPage, System.IO.FileMode.CreateNew)
-                WriteStreamToStream(info.OutputStream, fs)
-                fs.Close()
+                Using fs As New System.IO.FileStream(mainPage, System.IO.FileMode.CreateNew)
+                    WriteStreamToStream(info.OutputStream, fs)
+                End Using
                 Return mainPage
 
             Case HtmlOutputKind.ImageJpg
                 uniqueFilePath = GenUniqueFileNameWithExtension(".jpg")
 
-                Dim fs As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
-                WriteStreamToStream(info.OutputStream, fs)
-                fs.Close()
+                Using fs As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
+                    WriteStreamToStream(info.OutputStream, fs)
+                End Using
 
 
             Case HtmlOutputKind.ImagePng
                 uniqueFilePath = GenUniqueFileNameWithExtension(".png")
-                Dim f As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
-                WriteStreamToStream(info.OutputStream, f)
-                f.Close()
+                Using f As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
+                    WriteStreamToStream(info.OutputStream, f)
+                End Using
             ' Any other kind is saved with an .html extension.
             Case Else
                 uniqueFilePath = GenUniqueFileNameWithExtension(".html")
-                Dim f As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
-                WriteStreamToStream(info.OutputStream, f)
-                f.Close()
+                Using f As New System.IO.FileStream(uniqueFilePath, System.IO.FileMode.CreateNew)
+                    WriteStreamToStream(info.OutputStream, f)
+                End Using
         End Select
 
         Return uniqueFilePath

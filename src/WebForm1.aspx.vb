@@ -25,10 +25,10 @@ Public Class WebForm1
                     rpt.Run(False)
                 Catch ex As Exception
                     ' The error text replaces any buffered output, and the return skips the
-                    ' export.
+                    ' export. The exception's details go to the page's trace, not to the client.
                     Response.Clear()
                     Response.Write("<h1>Error running report:</h1>")
-                    Response.Write(ex.ToString)
+                    Trace.Warn("Report", "Error running report", ex)
                     Return
                 End Try
                 'Create the html pages here
