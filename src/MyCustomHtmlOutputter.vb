@@ -101,7 +101,7 @@ Public Class MyCustomHtmlOutputter
 
         'Create a random file name
         While (unique = False)
-            randomInt = random.[Next]()
+            randomInt = random.Next()
             Dim sb As New StringBuilder()
             sb.Append(dirToSave.FullName)
             sb.Append(System.IO.Path.DirectorySeparatorChar)
