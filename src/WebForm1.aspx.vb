@@ -17,7 +17,7 @@ Public Class WebForm1
         ' The Request indexer searches the query string, form, cookies and server variables. Only
         ' a Task value containing "Print" runs the report.
         If Request("Task") IsNot Nothing Then
-            If Request("Task").ToString.Contains("Print") Then
+            If Request("Task").Contains("Print") Then
 
 
                 Dim rpt As New SectionReport1
