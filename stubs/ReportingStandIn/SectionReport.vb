@@ -119,20 +119,9 @@ End Namespace
 
 Namespace DDCssLib
 
-    ''' <summary>A named style and the style it is based on; the stand-in applies no style.</summary>
+    ''' <summary>A named style and the style it is based on; the stand-in applies no style, so it keeps none.</summary>
     Public Class StyleSheetRule
-        Private ReadOnly definition As String
-        Private ReadOnly name As String
-        Private ReadOnly baseName As String
-
-        Public Sub New(ByVal definition As String, ByVal name As String)
-            Me.New(definition, name, Nothing)
-        End Sub
-
-        Public Sub New(ByVal definition As String, ByVal name As String, ByVal baseName As String)
-            Me.definition = definition
-            Me.name = name
-            Me.baseName = baseName
+        Public Sub New(ByVal definition As String, ByVal name As String, Optional ByVal baseName As String = Nothing)
         End Sub
     End Class
 
